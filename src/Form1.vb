@@ -952,7 +952,7 @@ Public Class Form1
         ' Runs on the background thread. It registers m_ReceiveEvent with the driver so the driver
         ' signals it when frames arrive.
         Dim res As TPCANStatus
-        Dim iBuffer As UInt32 = Convert.ToUInt32(m_ReceiveEvent.SafeWaitHandle.DangerousGetHandle.ToInt32)
+        Dim iBuffer As UInt64 = Convert.ToUInt64(m_ReceiveEvent.SafeWaitHandle.DangerousGetHandle.ToInt64)
 
         res = PCANBasic.SetValue(m_PcanHandle, TPCANParameter.PCAN_RECEIVE_EVENT, _
                                     iBuffer, Marshal.SizeOf(iBuffer))

@@ -1066,7 +1066,6 @@ Public Class Form1
         WriteToCAN(tb_nodeID.Text, "R")
         Threading.Thread.Sleep(50)
         ReadMessages()
-        tb_dataRead.Text = "Post Cal Values Reset"
 
         Readbox = 5
         For j = 0 To 3
@@ -1074,6 +1073,7 @@ Public Class Form1
             Threading.Thread.Sleep(50)
             ReadMessages()
         Next
+        tb_dataRead.Text = "Post Cal Values Reset"
 
 
     End Sub

@@ -490,7 +490,7 @@ Partial Class Form1
         'Form1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(17.0!, 36.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.ClientSize = New System.Drawing.Size(1074, 889)
         Me.Controls.Add(Me.cbbChannel)
         Me.Controls.Add(Me.Panel4)

@@ -54,17 +54,23 @@ Namespace Peak.Can.Basic
             End SyncLock
         End Sub
 
-        Public Shared ReadOnly Property NodeID As UInt32
+        Private Shared ReadOnly Property NodeID As UInt32
             Get
                 Return CUInt(&H400000 Or Serial)
             End Get
         End Property
 
-        ''' <summary>The counts the sensor reads now.</summary>
-        Public Shared ReadOnly Property Counts As Integer
+        ''' <summary>The counts for the applied pressure, before the adjustments.</summary>
+        Private Shared ReadOnly Property RawCounts As Double
             Get
-                Dim raw As Double = ZeroCounts + Pressure / FullScale * (FullScaleCounts - ZeroCounts)
-                Return CInt(Math.Max(0, Math.Min(65535, Math.Round(ZeroCounts + offset + (raw - ZeroCounts) * gain))))
+                Return ZeroCounts + Pressure / FullScale * (FullScaleCounts - ZeroCounts)
+            End Get
+        End Property
+
+        ''' <summary>The counts the sensor reads now.</summary>
+        Private Shared ReadOnly Property Counts As Integer
+            Get
+                Return CInt(Math.Max(0, Math.Min(65535, Math.Round(ZeroCounts + offset + (RawCounts - ZeroCounts) * gain))))
             End Get
         End Property
 
@@ -77,7 +83,7 @@ Namespace Peak.Can.Basic
                 value = (value << 8) Or frame.DATA(i)
             Next
             Dim readBack As Boolean = (value = &HFFFFFFFFUI)
-            Dim raw As Double = ZeroCounts + Pressure / FullScale * (FullScaleCounts - ZeroCounts)
+            Dim raw As Double = RawCounts
             SyncLock Sync
                 Select Case ChrW(frame.DATA(0))
                     Case "H"c

@@ -83,13 +83,14 @@ Namespace Peak.Can.Basic
                 value = (value << 8) Or frame.DATA(i)
             Next
             Dim readBack As Boolean = (value = &HFFFFFFFFUI)
-            Dim raw As Double = RawCounts
             SyncLock Sync
                 Select Case ChrW(frame.DATA(0))
                     Case "H"c
                         outputOn = False
+                        Schedule()
                     Case "E"c
                         outputOn = True
+                        Schedule()
                     Case "C"c
                         Dim text As Byte() = Encoding.ASCII.GetBytes(String.Join("*", "", Model, Serial, CalDate, FullScale, Units))
                         For start As Integer = 0 To text.Length - 1 Step 8
@@ -105,6 +106,7 @@ Namespace Peak.Can.Basic
                             Reply(New Byte() {AscW("O"c), LowByte(OutputPeriod), HighByte(OutputPeriod)})
                         Else
                             OutputPeriod = CInt(Math.Min(value, 655UI)) * 100
+                            Schedule()
                         End If
                     Case "A"c
                         If readBack Then
@@ -124,14 +126,14 @@ Namespace Peak.Can.Basic
                         SavedCode = FrequencyCode
                     Case "Z"c
                         If Math.Abs(Pressure) <= FullScale * 0.1 Then
-                            offset = -(raw - ZeroCounts) * gain
+                            offset = -(RawCounts - ZeroCounts) * gain
                             Reply(New Byte() {AscW("P"c)})
                         Else
                             Reply(New Byte() {AscW("Z"c), AscW("?"c)})
                         End If
                     Case "S"c
                         If Math.Abs(Pressure - FullScale) <= FullScale * 0.1 Then
-                            gain = (FullScaleCounts - ZeroCounts - offset) / (raw - ZeroCounts)
+                            gain = (FullScaleCounts - ZeroCounts - offset) / (RawCounts - ZeroCounts)
                             Reply(New Byte() {AscW("P"c)})
                         Else
                             Reply(New Byte() {AscW("S"c), AscW("?"c)})
@@ -144,7 +146,6 @@ Namespace Peak.Can.Basic
                         offset = 0
                         gain = 1
                 End Select
-                Schedule()
             End SyncLock
         End Sub
 
@@ -155,6 +156,7 @@ Namespace Peak.Can.Basic
             Reply(New Byte() {LowByte(value), HighByte(value), LowByte(Temperature), HighByte(Temperature), readingsSent, 0, 0, 0})
         End Sub
 
+        ' Starts, stops or retimes the periodic output after H, E or O.
         Private Shared Sub Schedule()
             Dim period As Integer = If(outputOn AndAlso OutputPeriod > 0, OutputPeriod, Timeout.Infinite)
             OutputTimer.Change(period, period)

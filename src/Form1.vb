@@ -15,6 +15,7 @@ Public Class Form1
     Private outper_flag As String
     Private samplefreq_flag As String
     Private filterset As Boolean
+    Private connectretries As Integer
 
     Private fac As Single
     Private FSPress As Single
@@ -276,14 +277,20 @@ Public Class Form1
                 RadioButton2.Checked = False
 
                 data = Split(tb_fscounts.Text, ":")
-                ' Repeats the connect until the FS counts read back by "X" reach 60000. If the box
-                ' has no ":", the check is skipped.
+                ' Repeats the connect, up to 10 times, until the FS counts read back by "X" reach
+                ' 60000. If the box has no ":", the check is skipped.
                 If (UBound(data) > 0) Then
 
                     If (Val(data(1)) < 60000) Then
                         ' By now tb_nodeID holds 8 characters, so the re-entered pass skips the
                         ' serial conversion and reuses the ID.
-                        b_EnterCanBus_Click_1(sender, e)
+                        If connectretries < 10 Then
+                            connectretries = connectretries + 1
+                            b_EnterCanBus_Click_1(sender, e)
+                            connectretries = connectretries - 1
+                        Else
+                            tb_dataRead.Text = "Error Reading Calib Data! Recycle Power and Try again"
+                        End If
                         Exit Sub
 
                     End If

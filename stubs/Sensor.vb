@@ -1,7 +1,7 @@
 ' Stand-in for the pressure sensor on the CAN bus (a device that cannot be had here). It
 ' answers the commands Form1 sends to its node ID, &H400000 Or its serial number, from its
 ' own state. Settings: SENSOR_SERIAL (default 123456) and SENSOR_PRESSURE, the applied
-' pressure in PSI (default 0), read at power-up; tests may set Pressure.
+' pressure in PSI (default 0), read at power-up; tests may set Pressure and FullScaleCounts.
 
 Namespace Peak.Can.Basic
 
@@ -12,11 +12,11 @@ Namespace Peak.Can.Basic
         Public Const FullScale As Integer = 100
         Public Const Units As String = "PSI"
         Public Const ZeroCounts As Integer = 2000
-        Public Const FullScaleCounts As Integer = 62000
         Public Const Temperature As Integer = 722 ' tenths of a degree F
 
         Public Shared Serial As Integer
         Public Shared Pressure As Double
+        Public Shared FullScaleCounts As Integer
         ''' <summary>Output period in ms; 0 is off.</summary>
         Public Shared OutputPeriod As Integer
         Public Shared MovingAverage As Integer
@@ -40,6 +40,7 @@ Namespace Peak.Can.Basic
             SyncLock Sync
                 Serial = CInt(If(Environment.GetEnvironmentVariable("SENSOR_SERIAL"), "123456"))
                 Pressure = Double.Parse(If(Environment.GetEnvironmentVariable("SENSOR_PRESSURE"), "0"), Globalization.CultureInfo.InvariantCulture)
+                FullScaleCounts = 62000
                 OutputPeriod = 0
                 MovingAverage = 10
                 FrequencyCode = 3

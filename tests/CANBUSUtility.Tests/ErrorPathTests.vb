@@ -40,6 +40,15 @@ Public Class ErrorPathTests
         Assert.False(Ctl("Panel2").Enabled)
     End Sub
 
+    <Fact>
+    Sub FullScaleCountsBelow60000StopRetryingTheConnect()
+        Open()
+        Sensor.FullScaleCounts = 50000
+        Ctl("tb_nodeID").Text = "123456"
+        Click("b_EnterCanBus")
+        Assert.Equal("Error Reading Calib Data! Recycle Power and Try again", Status())
+    End Sub
+
     <Theory>
     <InlineData("tb_movingavg", "abc", "Enter Numberic Value between 1 - 100")>
     <InlineData("tb_movingavg", "0", "Enter Numberic Value between 1 - 100")>

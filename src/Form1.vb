@@ -116,8 +116,13 @@ Public Class Form1
         Dim nodeidstr As String
         Dim spacervalue As String
         If tb_nodeID.Text <> "" Then
+            ' A 6-character entry must be a decimal serial number, any other a hex ID.
+            If Not IsNumeric(If(tb_nodeID.Text.Length = 6, "", "&H") & tb_nodeID.Text) Then
+                MsgBox("Please Enter Serial Number or Node ID and try again")
+                Exit Sub
+            End If
             ' Any other length is used as typed, as a hex ID. ReadMessages only matches replies
-            ' once the box holds exactly 8 characters.
+            ' once the box holds exactly 8 characters, and the filter is set for those.
             If tb_nodeID.Text.Length = 6 Then
                 nodeidstr = Trim(tb_nodeID.Text)
                 ' A 6-character entry is read as a decimal serial number, ORed into bit 22 to form
@@ -129,6 +134,8 @@ Public Class Form1
                     spacervalue = "0" + spacervalue
                 End While
                 tb_nodeID.Text = spacervalue
+            End If
+            If tb_nodeID.Text.Length = 8 Then
                 Ascflag = False
                 Readbox = 99
 

@@ -76,8 +76,8 @@ Public Class Form1
             Next
             inputstr = InputBox("Multiple CAN Hardware detected." & vbLf &
                                 msgBoxstr & vbLf & "Type the CAN Hardware Index you want to connect to(1,2..)", "CANBus Hardware", "1")
-            'If InputBox is cancelled, the index =1 is chosen
-            If inputstr = "" Then
+            'If InputBox is cancelled, or the answer is no listed index, the index =1 is chosen
+            If Not IsNumeric(inputstr) OrElse Int(inputstr) < 1 OrElse Int(inputstr) > cbbChannel.Items.Count Then
                 inputstr = "1"
             End If
             cbbChannel.SelectedIndex = Int(inputstr) - 1

@@ -182,7 +182,7 @@ Public Class Form1
                     End If
 
                 End While
-                If counter >= 10 Then
+                If counter >= 10 And (UBound(data) < 5 Or tb_dataRead.Text.Length > 100) Then
                     tb_dataRead.Text = "Error Reading Calib Data! Recycle Power and Try again"
                     Exit Sub
                 End If

@@ -339,7 +339,7 @@ Public Class Form1
     End Sub
 
     Private Sub tb_outputper_TextChanged_1(sender As Object, e As EventArgs) Handles tb_outputper.TextChanged
-        If (Val(tb_outputper.Text) < 0 Or Val(tb_outputper.Text) > 10000) Then
+        If (Val(tb_outputper.Text) < 0 Or Val(tb_outputper.Text) > 10000 Or (IsNumeric(tb_outputper.Text) = False And tb_outputper.Text <> "")) Then
             tb_outputper.Text = ""
             MsgBox("Enter Numric value between 100 and 10,000 or 0 for Off")
             Exit Sub

@@ -53,6 +53,7 @@ Public Class ErrorPathTests
     <InlineData("tb_movingavg", "abc", "Enter Numberic Value between 1 - 100")>
     <InlineData("tb_movingavg", "0", "Enter Numberic Value between 1 - 100")>
     <InlineData("tb_outputper", "-5", "Enter Numric value between 100 and 10,000 or 0 for Off")>
+    <InlineData("tb_outputper", "xyz", "Enter Numric value between 100 and 10,000 or 0 for Off")>
     Sub SettingOutOfRangeIsRefused(box As String, value As String, message As String)
         Open()
         Connect()

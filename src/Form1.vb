@@ -700,7 +700,7 @@ Public Class Form1
 
 
         If theMsg.LEN = 1 Then
-            outdata = Convert.ToChar(theMsg.DATA(index))
+            outdata = Convert.ToChar(theMsg.DATA(0))
         Else
 
 

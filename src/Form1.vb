@@ -862,7 +862,7 @@ Public Class Form1
         Do
             CANResult = PCANBasic.Read(m_PcanHandle, MyMsg, MyTimeStamp)
             If (CANResult = TPCANStatus.PCAN_ERROR_OK And
-                tb_nodeID.TextLength = 8 And
+                tb_nodeID.TextLength = 8 AndAlso
                 MyMsg.ID = Convert.ToInt32(tb_nodeID.Text, 16)) Then
                 ProcessMessage(MyMsg, ReadLen)
 

@@ -58,6 +58,13 @@ Public Class JobTests
         Click("b_applychanges")
         Sensor.Pressure = 25
         WaitFor(Function() Reading().StartsWith("25.00 72.2F "))
+        ' Readings that arrive while the node ID box is being retyped are passed over.
+        Ctl("tb_nodeID").Text = ""
+        Sensor.Pressure = 75
+        Threading.Thread.Sleep(300)
+        Application.DoEvents()
+        Ctl("tb_nodeID").Text = "0041E240"
+        WaitFor(Function() Reading().StartsWith("75.00 72.2F "))
     End Sub
 
     <Fact>

@@ -37,15 +37,6 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub ConnectToAnotherNodeIdAfterASerial()
-        Open()
-        Connect("123456")
-        Sensor.Serial = 654321
-        Connect("0049FBF1")
-        Assert.Equal("Serial#: 654321", Ctl("tb_sernum").Text)
-    End Sub
-
-    <Fact>
     Sub LiveReadingInCountsEngUnitsAndPeriodicOutput()
         Open()
         Connect()

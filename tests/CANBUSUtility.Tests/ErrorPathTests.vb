@@ -44,8 +44,7 @@ Public Class ErrorPathTests
     Sub FullScaleCountsBelow60000StopRetryingTheConnect()
         Open()
         Sensor.FullScaleCounts = 50000
-        Ctl("tb_nodeID").Text = "123456"
-        Click("b_EnterCanBus")
+        Connect()
         Assert.Equal("Error Reading Calib Data! Recycle Power and Try again", Status())
     End Sub
 

@@ -453,9 +453,9 @@ Public Class Form1
         Dim CANStsResult As TPCANStatus
         Dim data(7) As String
         Dim split(7) As Char
-        Dim msgid As Integer
-        Dim id1 As String
-        Dim data1 As String
+        Dim dataindex As Integer
+        Dim cmndcode As String
+        Dim cmndvalue As String
         Dim datalen As Integer
         Dim length As Integer
         Dim valtrans As String
@@ -467,59 +467,59 @@ Public Class Form1
         ' Commands with a value always give an 8-byte frame, because datalen is taken from the
         ' array length.
         If cmnd.Length > 2 Then
-            id1 = Mid(cmnd, 1, 1)
-            data1 = Mid(cmnd, 2)
+            cmndcode = Mid(cmnd, 1, 1)
+            cmndvalue = Mid(cmnd, 2)
             If IsNumeric(Mid(cmnd, 2, 1)) = False Or Mid(cmnd, 1, 1) = "D" Then
-                id1 = Mid(cmnd, 1, 2)
-                data1 = Mid(cmnd, 3, 6)
+                cmndcode = Mid(cmnd, 1, 2)
+                cmndvalue = Mid(cmnd, 3, 6)
                 valtrans = Mid(cmnd, 9)
             End If
             If Mid(cmnd, 1, 1) = "O" Or Mid(cmnd, 1, 1) = "Q" Or Mid(cmnd, 1, 1) = "A" Then
-                id1 = Mid(cmnd, 1, 1)
-                data1 = Mid(cmnd, 2)
+                cmndcode = Mid(cmnd, 1, 1)
+                cmndvalue = Mid(cmnd, 2)
             End If
-            If id1 = "I" Then
-                data1 = Mid(cmnd, 2, 6)
+            If cmndcode = "I" Then
+                cmndvalue = Mid(cmnd, 2, 6)
                 valtrans = Mid(cmnd, 8)
             End If
             If Mid(cmnd, 1, 1) = "C" Then
                 If cmnd.Length = 8 Then
-                    id1 = Mid(cmnd, 1, 1)
-                    data1 = Mid(cmnd, 2, 1)
+                    cmndcode = Mid(cmnd, 1, 1)
+                    cmndvalue = Mid(cmnd, 2, 1)
                     valtrans = Mid(cmnd, 3)
-                    data(1) = Hex(data1)
+                    data(1) = Hex(cmndvalue)
 
                 ElseIf cmnd.Length = 9 Then
-                    id1 = Mid(cmnd, 1, 1)
-                    data1 = Mid(cmnd, 2, 2)
+                    cmndcode = Mid(cmnd, 1, 1)
+                    cmndvalue = Mid(cmnd, 2, 2)
                     valtrans = Mid(cmnd, 4)
-                    data(1) = Hex(data1)
+                    data(1) = Hex(cmndvalue)
                 End If
             Else
                 'Set the value of data flushing the register
-                If (IsNumeric(data1)) Then
-                    data1 = Hex(data1)
+                If (IsNumeric(cmndvalue)) Then
+                    cmndvalue = Hex(cmndvalue)
                 End If
                 ' An odd count of hex digits gets a leading 0 so the loop below can take whole
                 ' byte pairs from the end.
-                If (data1.Length Mod 2) Then
-                    data1 = "0" & data1
+                If (cmndvalue.Length Mod 2) Then
+                    cmndvalue = "0" & cmndvalue
                 End If
 
-                msgid = id1.Length
+                dataindex = cmndcode.Length
                 ' Walks back from the last pair, so the least significant byte lands first.
-                For i As Integer = data1.length - 1 To 1 Step -2
-                    data(msgid) = Mid(data1, i, 2)
-                    msgid = msgid + 1
+                For i As Integer = cmndvalue.Length - 1 To 1 Step -2
+                    data(dataindex) = Mid(cmndvalue, i, 2)
+                    dataindex = dataindex + 1
                 Next
 
 
             End If
-            If (id1.Length = 1) Then
-                data(0) = ConvertTohex(id1)
+            If (cmndcode.Length = 1) Then
+                data(0) = ConvertTohex(cmndcode)
             Else
-                For i As Integer = 0 To id1.Length - 1
-                    data(i) = ConvertTohex(Mid(id1, i + 1, 1))
+                For i As Integer = 0 To cmndcode.Length - 1
+                    data(i) = ConvertTohex(Mid(cmndcode, i + 1, 1))
                 Next
 
             End If
@@ -527,7 +527,7 @@ Public Class Form1
 
             ' The value is padded to 8 hex digits and stored low byte first in bytes 4 to 7.
             ' Example: "1234" becomes 00001234, giving 34 12 00 00.
-            If valtrans.Length > 0 AndAlso id1 = "I" Then
+            If valtrans.Length > 0 AndAlso cmndcode = "I" Then
                 While (valtrans.Length < 8)
                     valtrans = "0" + valtrans
 
@@ -546,21 +546,21 @@ Public Class Form1
             If cmnd.Length <= 2 Then
 
                 If Mid(cmnd, 1, 1) = "O" Or Mid(cmnd, 1, 1) = "Q" Or Mid(cmnd, 1, 1) = "A" Then
-                    id1 = Mid(cmnd, 1, 1)
-                    data1 = Mid(cmnd, 2)
+                    cmndcode = Mid(cmnd, 1, 1)
+                    cmndvalue = Mid(cmnd, 2)
 
-                    data(0) = ConvertTohex(id1)
-                    If (IsNumeric(data1)) Then
-                        data1 = Hex(data1)
+                    data(0) = ConvertTohex(cmndcode)
+                    If (IsNumeric(cmndvalue)) Then
+                        cmndvalue = Hex(cmndvalue)
                     End If
-                    If (data1.Length Mod 2) Then
-                        data1 = "0" & data1
+                    If (cmndvalue.Length Mod 2) Then
+                        cmndvalue = "0" & cmndvalue
                     End If
 
-                    msgid = id1.Length
-                    For i As Integer = data1.length - 1 To 1 Step -2
-                        data(msgid) = Mid(data1, i, 2)
-                        msgid = msgid + 1
+                    dataindex = cmndcode.Length
+                    For i As Integer = cmndvalue.Length - 1 To 1 Step -2
+                        data(dataindex) = Mid(cmndvalue, i, 2)
+                        dataindex = dataindex + 1
                     Next
 
                     datalen = data.Length

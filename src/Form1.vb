@@ -996,14 +996,14 @@ Public Class Form1
     Private Function CANHwSearch(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Dim res As TPCANStatus
-        Dim handlesArray As UInt32
+        Dim channelCondition As UInt32
 
         Try
             For i As Integer = 0 To m_HandlesArray.Length - 1
 
-                res = PCANBasic.GetValue(m_HandlesArray(i), TPCANParameter.PCAN_CHANNEL_CONDITION, handlesArray, Marshal.SizeOf(handlesArray))
+                res = PCANBasic.GetValue(m_HandlesArray(i), TPCANParameter.PCAN_CHANNEL_CONDITION, channelCondition, Marshal.SizeOf(channelCondition))
 
-                If (res = TPCANStatus.PCAN_ERROR_OK) AndAlso (handlesArray = PCANBasic.PCAN_CHANNEL_AVAILABLE) Then
+                If (res = TPCANStatus.PCAN_ERROR_OK) AndAlso (channelCondition = PCANBasic.PCAN_CHANNEL_AVAILABLE) Then
 
                     ' The Handle is valid, the Hardware can be used.
                     ' We gets the associated USB/PCC/LAN channel index

@@ -937,7 +937,7 @@ Public Class Form1
         res = PCANBasic.SetValue(m_PcanHandle, TPCANParameter.PCAN_BUSOFF_AUTORESET, buff, Marshal.SizeOf(buff))
     End Sub
     Private Sub cbbChannel_SelectedIndexChanged(sender As Object, e As EventArgs)
-        Dim hexcbbchanneltext As String = cbbchannel.Text
+        Dim hexcbbchanneltext As String = cbbChannel.Text
 
 
         hexcbbchanneltext = hexcbbchanneltext.Substring(hexcbbchanneltext.IndexOf("("c) + 1, 2)
@@ -1159,7 +1159,7 @@ Public Class Form1
     End Sub
 
     Private Sub cbbChannel_SelectedIndexChanged_1(sender As Object, e As EventArgs) Handles cbbChannel.SelectedIndexChanged
-        Dim hexcbbchanneltext As String = cbbchannel.Text
+        Dim hexcbbchanneltext As String = cbbChannel.Text
 
 
         hexcbbchanneltext = hexcbbchanneltext.Substring(hexcbbchanneltext.IndexOf("("c) + 1, 2)

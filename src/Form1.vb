@@ -12,8 +12,8 @@ Public Class Form1
     Private outper As String
     Private samplefreq As String
     Private moveavg_flag As Boolean
-    Private outper_flag As String
-    Private samplefreq_flag As String
+    Private outper_flag As Boolean
+    Private samplefreq_flag As Boolean
     Private filterset As Boolean
     Private connectretries As Integer
 

@@ -128,8 +128,7 @@ Public Class Form1
                 ' A 6-character entry is read as a decimal serial number, ORed into bit 22 to form
                 ' the extended ID, and padded to 8 hex digits. Example: 123456 is 0x1E240, ORed
                 ' gives 0x41E240, shown as "0041E240".
-                spacervalue = Int(&H400000 Or Int(nodeidstr))
-                spacervalue = Hex(spacervalue)
+                spacervalue = Hex(&H400000 Or Int(nodeidstr))
                 While spacervalue.Length < 8
                     spacervalue = "0" + spacervalue
                 End While
@@ -896,8 +895,6 @@ Public Class Form1
     ''' </summary>
     Private Function ConvertTohex(ByVal comd As String) As String
 
-        Dim value As String
-
         ' First converts the string in a byte array
         Dim stringInBytes As Byte() = System.Text.Encoding.ASCII.GetBytes(comd)
 
@@ -905,9 +902,7 @@ Public Class Form1
         Dim hexvalue As String() = Array.ConvertAll(stringInBytes, Function(b) b.ToString("X2"))
 
         ' The result in one string
-        value = String.Join(String.Empty, hexvalue)
-
-        Return value
+        Return String.Join(String.Empty, hexvalue)
     End Function
 
     Private Sub btnInit_Click(sender As Object, e As EventArgs) Handles btnInit.Click

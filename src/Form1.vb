@@ -908,14 +908,14 @@ Public Class Form1
     Private Sub btnInit_Click(sender As Object, e As EventArgs) Handles btnInit.Click
         Dim res As TPCANStatus
         Dim buff As UInteger
-        buff = "1"
+        buff = 1
         'Connects a selected PCAN-Basic channel
         '
         m_Baudrate = TPCANBaudrate.PCAN_BAUD_250K
         ' PCAN-Basic uses the hardware type, I/O port and interrupt only for non-plug-and-play
         ' hardware.
         m_HwType = TPCANType.PCAN_TYPE_ISA
-        res = PCANBasic.Initialize(m_PcanHandle, m_Baudrate, m_HwType, Convert.ToUInt32("0100", 16), Convert.ToUInt16("3"))
+        res = PCANBasic.Initialize(m_PcanHandle, m_Baudrate, m_HwType, &H100, 3)
 
         If res <> TPCANStatus.PCAN_ERROR_OK Then
             MessageBox.Show(GetFormatedError(res))
@@ -1046,7 +1046,7 @@ Public Class Form1
         message_mask = &H0
         ' Close the message filter
         '
-        res = PCANBasic.SetValue(m_PcanHandle, TPCANParameter.PCAN_MESSAGE_FILTER, message_mask, Convert.ToUInt32(Len(message_mask)))
+        res = PCANBasic.SetValue(m_PcanHandle, TPCANParameter.PCAN_MESSAGE_FILTER, message_mask, Len(message_mask))
 
         If res <> TPCANStatus.PCAN_ERROR_OK Then
             PCANBasic.GetErrorText(res, 0, strMsg)

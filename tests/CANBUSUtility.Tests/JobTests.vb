@@ -2,7 +2,7 @@ Imports System.Reflection
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-''' <summary>One test a job of shared/jobs.md, through Form1 on the stand-in of stubs/.</summary>
+''' <summary>One test for each job the program does, through Form1 on the stand-ins of stubs/.</summary>
 Public Class JobTests
     Inherits Gui
 
